@@ -6,6 +6,10 @@ namespace WindowsService1
 {
     public partial class ProjectInstaller : Installer
     {
+        private System.ComponentModel.IContainer components;
+        private ServiceProcessInstaller _ServiceProcessInstaller1;
+        private ServiceInstaller _ServiceInstaller1;
+
         protected override void Dispose(bool disposing)
         {
             if (disposing)

@@ -6,6 +6,9 @@ namespace WindowsService1
 {
     public partial class Service1 : ServiceBase
     {
+        private System.ComponentModel.IContainer components;
+        private EventLog _EventLog1;
+
         public Service1()
         {
             InitializeComponent();

@@ -1,0 +1,19 @@
+using System.Windows.Forms;
+using Xunit;
+
+namespace CSharpTests
+{
+    public class SynchronizerTests
+    {
+        [Fact]
+        public void StartCountsBothThreadsToOneHundred()
+        {
+            using (var form = new Synchronizer.Form1())
+            {
+                form.Show();
+                ((Button)form.Controls["Button1"]).PerformClick();
+                Assert.Equal("100", form.Controls["TextBox1"].Text);
+            }
+        }
+    }
+}
