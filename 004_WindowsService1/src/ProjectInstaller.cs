@@ -3,6 +3,7 @@ using System.ServiceProcess;
 
 namespace WindowsService1
 {
+    [System.ComponentModel.RunInstaller(true)]
     public partial class ProjectInstaller : Installer
     {
         public ProjectInstaller()
