@@ -10,6 +10,9 @@ Partial Public Class Form1
         InitializeComponent()
 
         'Add any initialization after the InitializeComponent() call
+        ' Mono's DataGrid ends the current edit when it loses focus, with no check for a binding, so
+        ' the focused, unbound grid threw on the first click elsewhere; an empty table binds it.
+        DataGrid1.DataSource = New DataTable()
 
     End Sub
 
