@@ -227,8 +227,9 @@ class TdsSession(TcpClient client, SqliteConnection database)
     {
         int headers = BitConverter.ToInt32(message, 0);
         string sql = Encoding.Unicode.GetString(message, headers, message.Length - headers);
-        // SET options that SqlClient sends have no meaning for SQLite and are taken as they are.
-        sql = Regex.Replace(sql, @"(^|;)\s*SET\s+\w+\s+(ON|OFF)\s*(?=;|$)", "$1", RegexOptions.IgnoreCase);
+        // SET options that SqlClient sends (before and after a statement, as T-SQL allows) have no
+        // meaning for SQLite and are taken as they are.
+        sql = Regex.Replace(sql, @"\bSET\s+\w+\s+(ON|OFF)\b\s*;?", "", RegexOptions.IgnoreCase);
         var writer = new TokenWriter();
         if (sql.Trim(' ', ';', '\r', '\n', '\t') == "")
         {
