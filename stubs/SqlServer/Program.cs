@@ -106,7 +106,7 @@ class TdsSession(TcpClient client, SqliteConnection database)
     {
         byte[] message = tokens.ToArray();
         byte packetId = 1;
-        for (int offset = 0; offset < message.Length || offset == 0; offset += PacketSize - 8)
+        for (int offset = 0; ; offset += PacketSize - 8)
         {
             int length = Math.Min(PacketSize - 8, message.Length - offset);
             bool last = offset + length >= message.Length;
