@@ -5,5 +5,6 @@ set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build Enterprise.slnx
 export NTLM_USER_FILE="$PWD/stubs/ntlm_users"
-mono "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe" \
+packages=$(dotnet nuget locals global-packages --list | sed 's/^global-packages: //')
+mono "${packages%/}/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe" \
   tests/CSharpTests/bin/Debug/net48/CSharpTests.dll tests/VisualBasicTests/bin/Debug/net48/VisualBasicTests.dll -parallel none
