@@ -56,7 +56,7 @@ class TdsSession(TcpClient client, SqliteConnection database)
                         case 0x10: Login(message); break;
                         case 0x11: Authenticate(message); break;
                         case 0x01: Batch(message); break;
-                        default: Send(Error(new TokenWriter(), 50000, $"TDS message type {type} is not supported.")); break;
+                        default: Send(Error(50000, $"TDS message type {type} is not supported.")); break;
                     }
                 }
             }
@@ -178,7 +178,7 @@ class TdsSession(TcpClient client, SqliteConnection database)
         byte[] reply = negotiate?.GetOutgoingBlob(token, out status);
         if (status > NegotiateAuthenticationStatusCode.ContinueNeeded)
         {
-            Send(Error(new TokenWriter(), 18452, "Login failed. The login is from an untrusted domain and cannot be used with Integrated authentication.", 14));
+            Send(Error(18452, "Login failed. The login is from an untrusted domain and cannot be used with Integrated authentication.", 14));
         }
         else if (status == NegotiateAuthenticationStatusCode.ContinueNeeded)
         {
@@ -197,12 +197,12 @@ class TdsSession(TcpClient client, SqliteConnection database)
 
     void Accept()
     {
-        var writer = new TokenWriter();
         if (requestedDatabase != "" && !requestedDatabase.Equals("pubs", StringComparison.OrdinalIgnoreCase))
         {
-            Send(Error(writer, 4060, $"Cannot open database \"{requestedDatabase}\" requested by the login. The login failed.", 11));
+            Send(Error(4060, $"Cannot open database \"{requestedDatabase}\" requested by the login. The login failed.", 11));
             return;
         }
+        var writer = new TokenWriter();
         writer.EnvChange(1, "pubs", "master");
         writer.Write((byte)0xE3);
         writer.Write((ushort)(1 + 1 + Collation.Length + 1));
@@ -257,7 +257,7 @@ class TdsSession(TcpClient client, SqliteConnection database)
         }
         catch (SqliteException e)
         {
-            writer = Error(new TokenWriter(), 50000, e.Message);
+            writer = Error(50000, e.Message);
         }
         Send(writer);
     }
@@ -346,8 +346,9 @@ class TdsSession(TcpClient client, SqliteConnection database)
     }
 
     /// <summary>An ERROR token, which SqlClient raises as SqlException, and the DONE after it.</summary>
-    static TokenWriter Error(TokenWriter writer, int number, string message, byte severity = 16)
+    static TokenWriter Error(int number, string message, byte severity = 16)
     {
+        var writer = new TokenWriter();
         string server = Environment.MachineName;
         writer.Write((byte)0xAA);
         writer.Write((ushort)(4 + 1 + 1 + 2 + message.Length * 2 + 1 + server.Length * 2 + 1 + 4));
