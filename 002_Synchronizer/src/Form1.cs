@@ -47,7 +47,7 @@ namespace Synchronizer {
         public Form1()
         {
             this.counterObject = new counter();
-            // Both threads are created once here, before the form's controls exist.
+            // The first pair of threads is created here, before the form's controls exist.
             this.Thread1 = new Thread(CounterProcedure1);
             this.Thread2 = new Thread(CounterProcedure2);
             this.InitializeComponent();
@@ -116,6 +116,9 @@ namespace Synchronizer {
             // after all 100 increments (50 + 50).
             this.Thread1.Join();
             this.Thread2.Join();
+            // A thread can be started only once, so the next click gets a fresh pair.
+            this.Thread1 = new Thread(CounterProcedure1);
+            this.Thread2 = new Thread(CounterProcedure2);
             this.TextBox1.Text = Conversions.ToString(this.counterObject.intTotal);
         }
 
