@@ -273,7 +273,7 @@ class TdsSession(TcpClient client, SqliteConnection database)
             writer.Write(0u);
             writer.Write((ushort)0x0001);
             writer.Write(types[i].Type);
-            if (types[i].Type is 0xA7 or 0xAF or 0xE7)
+            if (IsText(types[i].Type))
             {
                 writer.Write((ushort)types[i].Size);
                 writer.Write(Collation);
@@ -314,9 +314,12 @@ class TdsSession(TcpClient client, SqliteConnection database)
         return (0xE7, 8000);
     }
 
+    /// <summary>varchar, char and nvarchar, which carry a collation and a two-byte length.</summary>
+    static bool IsText(byte type) => type is 0xA7 or 0xAF or 0xE7;
+
     static void WriteValue(TokenWriter writer, (byte Type, int Size) type, object value)
     {
-        if (type.Type is 0xA7 or 0xAF or 0xE7)
+        if (IsText(type.Type))
         {
             if (value == null)
             {
