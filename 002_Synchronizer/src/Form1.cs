@@ -125,23 +125,23 @@ namespace Synchronizer {
         private void CounterProcedure1()
         {
             // The counter runs from 1 to 50, so each procedure adds exactly 50.
-            int num2 = 1;
+            int intLoopIndex = 1;
             do
             {
-                object expression;
+                object objTotal;
                 // Both procedures lock this same object, so only one thread at a time can run a
                 // read-modify-write on intTotal.
                 Monitor.Enter(this.counterObject);
                 try
                 {
-                    expression = this.counterObject.intTotal;
+                    objTotal = this.counterObject.intTotal;
                     // Sleeping while the lock is held keeps the read-add-write window wide. Only
                     // the lock stops the other thread from reading the same value and losing an
                     // increment.
                     Thread.Sleep(1);
                     // The read value is boxed as an object, added as an object, then converted
                     // back to an int.
-                    this.counterObject.intTotal = Conversions.ToInteger(Operators.AddObject(expression, 1));
+                    this.counterObject.intTotal = Conversions.ToInteger(Operators.AddObject(objTotal, 1));
                 }
                 finally
                 {
@@ -149,31 +149,31 @@ namespace Synchronizer {
                     // other thread is never left waiting on Enter.
                     Monitor.Exit(this.counterObject);
                 }
-                num2++;
+                intLoopIndex++;
             }
-            while (num2 <= 50);
+            while (intLoopIndex <= 50);
         }
 
         private void CounterProcedure2()
         {
-            int num2 = 1;
+            int intLoopIndex = 1;
             do
             {
-                object expression;
+                object objTotal;
                 Monitor.Enter(this.counterObject);
                 try
                 {
-                    expression = this.counterObject.intTotal;
+                    objTotal = this.counterObject.intTotal;
                     Thread.Sleep(1);
-                    this.counterObject.intTotal = Conversions.ToInteger(Operators.AddObject(expression, 1));
+                    this.counterObject.intTotal = Conversions.ToInteger(Operators.AddObject(objTotal, 1));
                 }
                 finally
                 {
                     Monitor.Exit(this.counterObject);
                 }
-                num2++;
+                intLoopIndex++;
             }
-            while (num2 <= 50);
+            while (intLoopIndex <= 50);
         }
         private Button _Button1;
 
