@@ -40,22 +40,18 @@ namespace ReadFields
 			this.TextBox3.Text = this.TextBox3.Text + "------------" + "\r\n";
 			this.TextBox4.Text = this.TextBox4.Text + "------------" + "\r\n";
 			
-			i = 0;
 			for (i = 0; i <= (DataSet11.Tables["authors"].Rows.Count - 1); i++)
 			{
 				TextBox1.Text = TextBox1.Text + DataSet11.Tables["authors"].Rows[i][0] + "\r\n";
 			}
-			j = 0;
 			for (j = 0; j <= (DataSet11.Tables["authors"].Rows.Count - 1); j++)
 			{
 			TextBox2.Text = TextBox2.Text + DataSet11.Tables["authors"].Rows[j][1] + "\r\n";
 		}
-			k = 0;
 			for (k = 0; k <= (DataSet11.Tables["authors"].Rows.Count - 1); k++)
 			{
 		TextBox3.Text = TextBox3.Text + DataSet11.Tables["authors"].Rows[k][2] + "\r\n";
 		}
-			m = 0;
 			for (m = 0; m <= (DataSet11.Tables["authors"].Rows.Count - 1); m++)
 			{
 		TextBox4.Text = TextBox4.Text + DataSet11.Tables["authors"].Rows[m][3] + "\r\n";
