@@ -105,7 +105,6 @@ Partial Public Class Form1
         customersDataSet = New DataSet()
 
         ' Add the table.
-        customersDataSet = New DataSet()
         ' A table can belong to only one data set at a time. Because the table is new on every
         ' click, this add never meets one that is already owned.
         customersDataSet.Tables.Add(customersTable)
